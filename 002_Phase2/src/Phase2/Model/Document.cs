@@ -9,7 +9,6 @@ using Phase2.Core.Commands;
 using Phase2.Model.Areas;
 using Phase2.Model.Levels;
 using Phase2.Model.Parameters;
-using Phase2.Model.Places;
 using Phase2.Model.Report;
 using System;
 using System.Collections.Generic;

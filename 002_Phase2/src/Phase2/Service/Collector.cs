@@ -4,7 +4,6 @@
  * park placement list as is.
  */
 using Phase2.Model;
-using Phase2.Model.Places;
 using Phase2.Model.Report;
 using System.Collections.Generic;
 using System.ComponentModel.DataAnnotations;

@@ -12,15 +12,10 @@ using Microsoft.Win32;
 using Phase2.Model;
 using Phase2.Model.Calculation;
 using Phase2.Model.Exports;
-using Phase2.Model.Exports.SubFloorExhibit;
-using Phase2.Model.ExternalWalls;
 using Phase2.Model.Levels;
 using Phase2.Model.Parameters;
-using Phase2.Model.Plans;
-using Phase2.Model.Renders;
 using Phase2.Model.Report;
 using Phase2.Utilities;
-using Phase2.Views;
 using System;
 using System.Collections.Generic;
 using System.Collections.ObjectModel;
@@ -571,11 +566,11 @@ namespace Phase2.ViewModel
                     SiteAreaDeduct = AreaReport.Where(n => Para.SiteAreaValue == n.Site_Area_Defination).Sum(a => a.Area) < AreaReport.Where(w => w.Site_Area_Defination == Para.SiteAreaDeductValue).Sum(a => a.Area) ? 0 : AreaReport.Where(w => w.Site_Area_Defination == Para.SiteAreaDeductValue).Sum(a => a.Area),
 
                     ExcemptedGfaForDomviaLS = AreaReport.ToList().Where(x => Para.DomGFAvalues.Contains(x.GFA_Definition) || (Para.DomExemptAreavalues.Contains(x.GFA_Definition) && x.GFA_Concession_Definition == Para.LSDomValue))
-                    .SelectMany(x => x.Objects).Where(n => Para.DomLandsDvalues.Contains(n.GFA_Definition) && n.GFA_Concession_Definition != Para.LSDomValue).Sum(a => a.PickedArea),
+                    .SelectMany(x => x.Objects).Where(n => Para.LNDDomGFAvalues.Contains(n.GFA_Definition) && n.GFA_Concession_Definition != Para.LSDomValue).Sum(a => a.PickedArea),
 
                     ExcemptedGfaForNonDomviaLS = AreaReport.ToList().Where(x => Para.NonDomGFAvalues.Contains(x.GFA_Definition) || (Para.NonDomExemptAreavalues.Contains(x.GFA_Definition)
                       && (x.GFA_Concession_Definition == Para.LSHotelValue || x.GFA_Concession_Definition == Para.LSOfficeValue)))
-                    .SelectMany(x => x.Objects).Where(n => (Para.NonDomLandsDvalues.Contains(n.GFA_Definition)) && (n.GFA_Concession_Definition != Para.LSHotelValue || n.GFA_Concession_Definition != Para.LSOfficeValue)).Sum(a => a.PickedArea),
+                    .SelectMany(x => x.Objects).Where(n => (Para.LNDNonDomGFAvalues.Contains(n.GFA_Definition)) && (n.GFA_Concession_Definition != Para.LSHotelValue || n.GFA_Concession_Definition != Para.LSOfficeValue)).Sum(a => a.PickedArea),
 
                     ExcemptedGfaForDomviaLSLands = AreaReport.ToList().Where(x => Para.DomGFAvalues.Contains(x.GFA_Definition) || (Para.DomExemptAreavalues.Contains(x.GFA_Definition) && x.GFA_Concession_Definition == Para.LSDomValue))
                     .SelectMany(x => x.Objects).Where(n => n.GFA_Definition == Para.LandsDDomExemptAreavalue && n.GFA_Concession_Definition != Para.LSDomValue).Sum(a => a.PickedArea),
@@ -585,13 +580,13 @@ namespace Phase2.ViewModel
                     .SelectMany(x => x.Objects).Where(n => (n.GFA_Definition == Para.LandsDNonDomExemptAreavalue) && (n.GFA_Concession_Definition != Para.LSHotelValue || n.GFA_Concession_Definition != Para.LSOfficeValue)).Sum(a => a.PickedArea),
 
 
-                    Non_Domestic_UFA_Areas_not_meeting_BPIU_Requirement = AreaReport.ToList().Where(x => Para.DomExemptAreavalues.Contains(x.GFA_Definition) && x.Area < 6.5).SelectMany(x => x.Objects).Where(n => Para.DomExemptTaggedAreavalues.Contains(n.GFA_Definition)).Sum(a => a.PickedArea) +
-                    AreaReport.ToList().Where(x => Para.NonDomExemptAreavalues.Contains(x.GFA_Definition) && x.Area < 6.5).SelectMany(x => x.Objects).Where(n => Para.NonDomExemptTaggedAreavalues.Contains(n.GFA_Definition)).Sum(a => a.PickedArea),
+                    Non_Domestic_UFA_Areas_not_meeting_BPIU_Requirement = AreaReport.ToList().Where(x => Para.DomExemptAreavalues.Contains(x.GFA_Definition) && x.Area < 6.5).SelectMany(x => x.Objects).Where(n => Para.DomExemptAreavalues.Contains(n.GFA_Definition)).Sum(a => a.PickedArea) +
+                    AreaReport.ToList().Where(x => Para.NonDomExemptAreavalues.Contains(x.GFA_Definition) && x.Area < 6.5).SelectMany(x => x.Objects).Where(n => Para.NonDomExemptAreavalues.Contains(n.GFA_Definition)).Sum(a => a.PickedArea),
 
                     Total_Area_of_Unenclosed_Canopy_Drop_Off_Points = AreaReport.ToList().Where(x => Para.DomExemptAreavalues.Contains(x.GFA_Definition))
-                    .SelectMany(x => x.Objects).Where(n => Para.DomExemptTaggedAreavalues.Contains(n.GFA_Definition)).Sum(a => a.PickedArea) +
+                    .SelectMany(x => x.Objects).Where(n => Para.DomExemptAreavalues.Contains(n.GFA_Definition)).Sum(a => a.PickedArea) +
                     AreaReport.ToList().Where(x => Para.NonDomExemptAreavalues.Contains(x.GFA_Definition))
-                    .SelectMany(x => x.Objects).Where(n => Para.NonDomExemptTaggedAreavalues.Contains(n.GFA_Definition)).Sum(a => a.PickedArea)
+                    .SelectMany(x => x.Objects).Where(n => Para.NonDomExemptAreavalues.Contains(n.GFA_Definition)).Sum(a => a.PickedArea)
 
                 };
 
@@ -804,14 +799,14 @@ namespace Phase2.ViewModel
                                         Non_Dom_SC_overheight = AreaReport.Where(n => n.SiteCoverageDefinition == Para.NonDomSCvalue && UnitConversion.FeettoM(n.Elevation) - StreetLevel <= 15.0).Sum(a => a.Area),
                     Dom_SC_minus_NOFA = AreaReport.ToList().Where(x => Para.DomSCvalue == x.SiteCoverageDefinition || Para.DomSCDeductvalue == x.SiteCoverageDefinition).
                              SelectMany(x => x.Objects).Where(w => w.NOFAClassification == Para.RevitBoolParaYesValue || w.NOFA_Misc_Deduction == Para.RevitBoolParaYesValue).
-                             DefaultIfEmpty().Sum(a => a.PickedArea),
+                             Sum(a => a.PickedArea),
 
                     Dom_SC_minus_OS = AreaReport.ToList().Where(x => Para.DomSCvalue == x.SiteCoverageDefinition || Para.DomSCDeductvalue == x.SiteCoverageDefinition).
                            SelectMany(x => x.Objects).Where(w => w.OpenSpaceClassification == Para.RevitBoolParaYesValue || w.OpenSpace_Misc_Deduction == Para.RevitBoolParaYesValue).
-                           DefaultIfEmpty().Sum(a => a.PickedArea),
+                           Sum(a => a.PickedArea),
                     Dom_SC_minus_Greenery = AreaReport.ToList().Where(x => Para.DomSCvalue == x.SiteCoverageDefinition || Para.DomSCDeductvalue == x.SiteCoverageDefinition).
                           SelectMany(x => x.Objects).Where(w => w.GreeneryGreenRoof == Para.RevitBoolParaYesValue || w.Greenery_Misc_Deduction == Para.RevitBoolParaYesValue).
-                           DefaultIfEmpty().Sum(a => a.PickedArea),
+                           Sum(a => a.PickedArea),
 
                     Dom_SC_minus_Misc = AreaReport.ToList().Where(x => Para.DomSCvalue == x.SiteCoverageDefinition || Para.DomSCDeductvalue == x.SiteCoverageDefinition).
                           SelectMany(x => x.Objects).Where(w => w.Dom_SC_Misc_Deduction == Para.RevitBoolParaYesValue
@@ -820,20 +815,20 @@ namespace Phase2.ViewModel
                           || w.SC_Caretaker_Office == Para.RevitBoolParaYesValue
                           || w.SC_Caretaker_Quarter == Para.RevitBoolParaYesValue
                           || w.NonDom_SC_Misc_Deduction == Para.RevitBoolParaYesValue).
-                           DefaultIfEmpty().Sum(a => a.PickedArea),
+                           Sum(a => a.PickedArea),
 
                     #endregion
                     #region greenery
                     Non_Dom_SC_minus_NOFA = AreaReport.ToList().Where(x => Para.NonDomSCvalue == x.SiteCoverageDefinition || Para.NonDomSCDeductvalue == x.SiteCoverageDefinition).
                             SelectMany(x => x.Objects).Where(w => w.NOFAClassification == Para.RevitBoolParaYesValue || w.NOFA_Misc_Deduction == Para.RevitBoolParaYesValue).
-                            DefaultIfEmpty().Sum(a => a.PickedArea),
+                            Sum(a => a.PickedArea),
 
                     Non_Dom_SC_minus_OS = AreaReport.ToList().Where(x => Para.NonDomSCvalue == x.SiteCoverageDefinition || Para.NonDomSCDeductvalue == x.SiteCoverageDefinition).
                           SelectMany(x => x.Objects).Where(w => w.OpenSpaceClassification == Para.RevitBoolParaYesValue || w.OpenSpace_Misc_Deduction == Para.RevitBoolParaYesValue).
-                          DefaultIfEmpty().Sum(a => a.PickedArea),
+                          Sum(a => a.PickedArea),
                     Non_Dom_SC_minus_Greenery = AreaReport.ToList().Where(x => Para.NonDomSCvalue == x.SiteCoverageDefinition || Para.NonDomSCDeductvalue == x.SiteCoverageDefinition).
                           SelectMany(x => x.Objects).Where(w => w.GreeneryGreenRoof == Para.RevitBoolParaYesValue || w.Greenery_Misc_Deduction == Para.RevitBoolParaYesValue).
-                          DefaultIfEmpty().Sum(a => a.PickedArea),
+                          Sum(a => a.PickedArea),
 
                     Non_Dom_SC_minus_Misc = AreaReport.ToList().Where(x => Para.NonDomSCvalue == x.SiteCoverageDefinition || Para.NonDomSCDeductvalue == x.SiteCoverageDefinition).
                          SelectMany(x => x.Objects).Where(w => w.Dom_SC_Misc_Deduction == Para.RevitBoolParaYesValue
@@ -842,7 +837,7 @@ namespace Phase2.ViewModel
                          || w.SC_Caretaker_Office == Para.RevitBoolParaYesValue
                          || w.SC_Caretaker_Quarter == Para.RevitBoolParaYesValue
                          || w.NonDom_SC_Misc_Deduction == Para.RevitBoolParaYesValue).
-                          DefaultIfEmpty().Sum(a => a.PickedArea),
+                          Sum(a => a.PickedArea),
 
                     #endregion Greenery
                     Dom_SCAdd = AreaReport.Where(n => n.SiteCoverageDefinition == Para.DomSCvalue).Sum(a => a.PickedArea),
@@ -876,16 +871,16 @@ namespace Phase2.ViewModel
                     #region AreaReport0
 
                     CarparkExempt = AreaReport.ToList().Where(x => Para.CarParkValues.Contains(x.GFA_Concession_Definition)).
-                    SelectMany(x => x.Objects).DefaultIfEmpty().Sum(a => a.PickedArea)
+                    SelectMany(x => x.Objects).Sum(a => a.PickedArea)
                     ,
                     Carpark1 = AreaReport.ToList().Where(x => x.GFA_Concession_Definition == Para.Concession01CarparkProRataPercentValue).
-                    SelectMany(x => x.Objects).DefaultIfEmpty().Sum(a => a.PickedArea)
+                    SelectMany(x => x.Objects).Sum(a => a.PickedArea)
                     ,
                     Carpark100 = AreaReport.ToList().Where(x => x.GFA_Concession_Definition == Para.Concession01Carpark100PercentValue)
-                    .SelectMany(x => x.Objects).DefaultIfEmpty().Sum(a => a.PickedArea)
+                    .SelectMany(x => x.Objects).Sum(a => a.PickedArea)
                     ,
                     Carpark50 = AreaReport.ToList().Where(x => x.GFA_Concession_Definition == Para.Concession01Carpark50PercentValue)
-                    .SelectMany(x => x.Objects).DefaultIfEmpty().Sum(a => a.PickedArea)
+                    .SelectMany(x => x.Objects).Sum(a => a.PickedArea)
                     ,
 
                     #endregion

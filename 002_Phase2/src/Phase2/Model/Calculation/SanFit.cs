@@ -7,9 +7,11 @@
  * GetOccupancyFactor reads a second table keyed by the same classification strings. BFAWC and
  * BFAUrinal size the accessible fittings from non-domestic counts.
  */
+using Phase2.Model.Report;
 using SanFitCalculations;
 using System;
 using System.Collections.Generic;
+using System.Linq;
 
 namespace Phase2.Model.Calculation
 {
@@ -237,6 +239,54 @@ namespace Phase2.Model.Calculation
             if (NonDomUrinal == 0)
                 return 0;
             return 1;
+        }
+
+        /// <summary>
+        /// Capacity of one area: its person count where given; else, for the "Others"
+        /// classifications (occupancy factor -1), its actual count; else its picked area over the
+        /// occupancy factor (the overriding one where given), rounded up. No factor gives 0.
+        /// </summary>
+        public static int SFCapacity(this _nUFA _N, AreaObject area)
+        {
+            if (area.Person_Count > 0)
+                return area.Person_Count;
+            double factor = area.Overriding_Occupancy_Factor > 0 ? area.Overriding_Occupancy_Factor : _N.GetOccupancyFactor(area.Use_Classification);
+            if (factor < 0)
+                return (int)area.Actual_No_of_Person;
+            if (factor == 0)
+                return 0;
+            return (int)Math.Ceiling(area.PickedArea / factor);
+        }
+
+        /// <summary>
+        /// Works out the capacity of one SF zone from its areas and the fitments it requires under
+        /// the category of its first classified area, and stores both on every area of the zone. Groups that
+        /// share (SanFitShareString) get shared counts, the others male and female counts.
+        /// </summary>
+        public static void SFZoneRequirement(this _nUFA _N, IEnumerable<AreaObject> zoneAreas)
+        {
+            int capacity = zoneAreas.Sum(a => _N.SFCapacity(a));
+            string category = zoneAreas.Select(a => a.SF_Category).FirstOrDefault(c => c != "") ?? "";
+            int gid = _N.SF_GID(category, capacity);
+            string m = _N.SanFitMale(gid, capacity);
+            string f = _N.SanFitFemale(gid, capacity, m);
+            int wcM = _N.SanFitMaleWC(gid, capacity, m);
+            int wcF = _N.SanFitFemaleWC(gid, capacity, f);
+            int basinM = _N.SanFitMaleBasin(gid, m, wcM);
+            int basinF = _N.SanFitFemaleBasin(gid, capacity, f, wcF);
+            bool share = _N.SanFitShareString(gid, capacity) != "N/A";
+            foreach (var area in zoneAreas)
+            {
+                area.SFZoneCapacity = capacity;
+                area.SFShareReqWC = share ? wcM : 0;
+                area.SFShareReqBasin = share ? basinM : 0;
+                area.SFMaleReqWC = share ? 0 : wcM;
+                area.SFMaleReqBasin = share ? 0 : basinM;
+                area.SFFemaleReqWC = wcF;
+                area.SFFemaleReqBasin = basinF;
+                area.SFMaleReqUrinal = _N.SanFitMaleUrinal(gid, m, wcM);
+                area.SFShareReqBath = _N.SanFitMaleBath(gid, m, wcM) + _N.SanFitFemaleBath(gid, wcF);
+            }
         }
 
         #endregion

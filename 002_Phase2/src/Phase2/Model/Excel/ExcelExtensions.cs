@@ -1,6 +1,6 @@
 /*
  * Writes any sequence of objects to a new workbook file through EPPlus, with one row per item and
- * one column per public property. The license context is set before the package is created.
+ * one column per public property. EPPlus 4.5.3.3 (LGPL) asks for no licence context.
  */
 using OfficeOpenXml;
 using System.Collections.Generic;
@@ -14,8 +14,6 @@ namespace Phase2.Model.Excel
     {
         public static void ExportToExcel<T>(this IEnumerable<T> data, string filePath)
         {
-            ExcelPackage.LicenseContext = LicenseContext.Commercial;
-
             using (var package = new ExcelPackage())
             {
                 var worksheet = package.Workbook.Worksheets.Add("Sheet1");

@@ -85,6 +85,10 @@ namespace Phase2.Model.Levels
         public int index { get; set; }
 
         public double Elevation;
+        /// <summary>
+        /// Elevation in metres, as the report getters compare it with street level.
+        /// </summary>
+        public double ProjectElevation => Phase2.Model.Calculation.UnitConversion.FeettoM(Elevation);
 
 
         /// <summary>

@@ -565,6 +565,18 @@ namespace Phase2.Model.Report
             get{return NoofStory * RoomArea;}
         }
 
+        /// <summary>
+        /// The report figures of this area: Area is its single-storey area, PickedArea the area
+        /// picked over all its storeys, GrossFloorArea that area less the MiC exemption on each
+        /// storey, and z the height of its level. Objects are the areas this report row stands
+        /// for, which for a loaded area is the area itself.
+        /// </summary>
+        public double Area => RoomArea;
+        public double PickedArea => SubTotalArea;
+        public double GrossFloorArea => AccountableGFAItem4 * NoofStory;
+        public double z => Elevation;
+        public IEnumerable<AreaObject> Objects => new[] { this };
+
         [Display(Description = "Typical Levels Range Name")]
         public string TypLvNameRange { get; set; }
         [Display(Description = "Typical Levels Total Height")]
