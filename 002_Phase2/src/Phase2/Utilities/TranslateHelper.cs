@@ -14,6 +14,7 @@ namespace Phase2.Utilities
         public static TranslateHelper Para { get; set; }
 
         private readonly IEnumerable<AreaObject> areas;
+        private readonly Phase2.Model.Parameters.Parameters para = new Phase2.Model.Parameters.Parameters();
 
         public TranslateHelper(IEnumerable<AreaObject> areas)
         {
@@ -23,14 +24,13 @@ namespace Phase2.Utilities
         /// <summary>
         /// Above-ground car parks are the ones disregarded at 50 %.
         /// </summary>
-        public string CarparkAboveGround { get; } = new Phase2.Model.Parameters.Parameters().Concession01Carpark50PercentValue;
+        public string CarparkAboveGround => para.Concession01Carpark50PercentValue;
 
         /// <summary>
         /// Distinct levels of the areas whose GFA_Definition is domestic or non-domestic GFA.
         /// </summary>
         public IEnumerable<Level> GetListofLevelswithGFAAreaObject()
         {
-            var para = new Phase2.Model.Parameters.Parameters();
             return AreaObject.GetLevelwAObj(areas.Where(a => a.Level != null
                 && (para.DomGFAvalues.Contains(a.GFA_Definition) || para.NonDomGFAvalues.Contains(a.GFA_Definition))));
         }

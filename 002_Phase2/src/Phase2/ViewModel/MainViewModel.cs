@@ -193,6 +193,12 @@ namespace Phase2.ViewModel
         {
             var nUFA = new SanFitCalculations._nUFA();
             var figures = new List<(string, object)>();
+            string[] wc = { Para.WaterclosetSanFitFamily, Para.accessibleWCSSanFitFamily };
+            string[] basin = { Para.BasinSanFitFamily };
+            string[] urinal = { Para.UrinalSanFitFamily, Para.accessibleURNSanFitFamily };
+            string[] bath = { Para.BathtubSanFitFamily, Para.ShowermixersSanFitFamily };
+            string[] male = { Para.Male, Para.AccessibleMale }, female = { Para.Female, Para.AccessibleFemale }, share = { Para.Share_Domestic };
+            string[] all = male.Concat(female).Concat(share).ToArray();
             foreach (var zone in AreaReport.Where(a => !string.IsNullOrEmpty(a.Object_SF_Zone)).GroupBy(a => a.Object_SF_Zone))
             {
                 nUFA.SFZoneRequirement(zone);
@@ -200,12 +206,6 @@ namespace Phase2.ViewModel
                 var fittings = doc.plmSanFitfamilyInstanceObjs.Where(p => p.Obj_SF_Zone == zone.Key).ToList();
                 Func<string[], string[], int> provided = (families, types) =>
                     fittings.Count(p => families.Contains(p.FamilyName) && types.Contains(p.ToiltetType));
-                string[] wc = { Para.WaterclosetSanFitFamily, Para.accessibleWCSSanFitFamily };
-                string[] basin = { Para.BasinSanFitFamily };
-                string[] urinal = { Para.UrinalSanFitFamily, Para.accessibleURNSanFitFamily };
-                string[] bath = { Para.BathtubSanFitFamily, Para.ShowermixersSanFitFamily };
-                string[] male = { Para.Male, Para.AccessibleMale }, female = { Para.Female, Para.AccessibleFemale }, share = { Para.Share_Domestic };
-                string[] all = male.Concat(female).Concat(share).ToArray();
                 figures.Add((zone.Key + " Capacity", req.SFZoneCapacity));
                 foreach (var (item, required, families, types) in new[]
                 {
