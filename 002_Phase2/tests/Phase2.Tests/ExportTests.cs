@@ -3,7 +3,12 @@ using System.IO;
 using System.Linq;
 using System.Text;
 using OfficeOpenXml;
+using Phase2.Core.Commands;
+using Phase2.ViewModel;
 using Xunit;
+
+// Program keeps its document and the view-model keeps its Parameters in static fields.
+[assembly: CollectionBehavior(DisableTestParallelization = true)]
 
 namespace Phase2.Tests
 {
@@ -37,6 +42,36 @@ namespace Phase2.Tests
         {
             Assert.Equal(2.0, Convert.ToDouble(Figure(1, "SanitaryFitment", "Z1 Share WC Required")));
             Assert.Equal(2.0, Convert.ToDouble(Figure(1, "SanitaryFitment", "Z2 Male Urinal Provided")));
+        }
+
+        [Fact]
+        public void ViewModelGettersSumTheExampleAreas()
+        {
+            Figure(1, "GFA", "Dom_GFA");
+            var viewModel = new MainViewModel(BDExportCommand.doc);
+            // Domestic sums each row's Area (Flat A 90 + Flat B 81), non-domestic its Objects' PickedArea (60 + 120).
+            Assert.Equal(171.0, viewModel.TSEsCalculations.Dom_TOTAL_POINT_TSE);
+            Assert.Equal(180.0, viewModel.TSEsCalculations.NonDom_TOTAL_POINT_TSE);
+            // Only Flat B (1/F, 60 above ground) lies over 15 m.
+            Assert.Equal(81.0, viewModel.SetBackCoveradjustCalculations.Dom_OVERHEIGHT_TSE);
+            viewModel.LandsDFigures(BDExportCommand.doc);
+            Assert.Equal(1000.0, viewModel.AreaListCalculations.SiteAreaValues);
+        }
+
+        [Fact]
+        public void CheckedSetterShowsItsOwnCategory()
+        {
+            Figure(1, "GFA", "Dom_GFA");
+            var viewModel = new MainViewModel(BDExportCommand.doc);
+            // GFA2 shows entry 3, the non-domestic GFA (Shop 60 + Office 120), with the balcony 5
+            // and lift shaft 8 among the other concessions.
+            viewModel.GFA2Checked = true;
+            Assert.Equal("180", viewModel.GFA);
+            Assert.Equal(1000.0, viewModel.SiteArea);
+            Assert.Equal("13", viewModel.Others);
+            // Greenery counts the primary-zone lawn 40 whole and the pond 20 at half.
+            viewModel.GreeneryChecked = true;
+            Assert.Equal("50", viewModel.GFA);
         }
 
         [Fact]
