@@ -1,7 +1,7 @@
 /*
  * Stand-in for Excel's interop assembly (Microsoft.Office.Interop.Excel); there is no COM and no
  * Excel here. It holds only the members Phase2 calls: open or create a workbook at a path, find or
- * add a worksheet by name, write and read cell values, name a block of cells and save. The real
+ * add a worksheet by name, write cell values, name a block of cells and save. The real
  * work is handed on to EPPlus 4.5.3.3, so what it saves is an ordinary .xlsx file.
  */
 using OfficeOpenXml;
@@ -50,8 +50,6 @@ namespace Microsoft.Office.Interop.Excel
         private readonly Workbook workbook;
 
         internal Sheets(Workbook workbook) { this.workbook = workbook; }
-
-        public int Count => workbook.Package.Workbook.Worksheets.Count;
 
         /// <summary>Adds a worksheet with a free name such as "Sheet1"; the caller may rename it.</summary>
         public Worksheet Add()
@@ -107,7 +105,7 @@ namespace Microsoft.Office.Interop.Excel
 
         public Range this[Range first, Range last] => new Range(sheet, first.Row, first.Column, last.LastRow, last.LastColumn);
 
-        public object Value2 { get => Cells.Value; set => Cells.Value = value; }
+        public object Value2 { set => Cells.Value = value; }
     }
 
     public class Names

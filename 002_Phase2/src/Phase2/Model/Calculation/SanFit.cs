@@ -274,6 +274,8 @@ namespace Phase2.Model.Calculation
             int wcF = _N.SanFitFemaleWC(gid, capacity, f);
             int basinM = _N.SanFitMaleBasin(gid, m, wcM);
             int basinF = _N.SanFitFemaleBasin(gid, capacity, f, wcF);
+            int urinalM = _N.SanFitMaleUrinal(gid, m, wcM);
+            int bath = _N.SanFitMaleBath(gid, m, wcM) + _N.SanFitFemaleBath(gid, wcF);
             bool share = _N.SanFitShareString(gid, capacity) != "N/A";
             foreach (var area in zoneAreas)
             {
@@ -284,8 +286,8 @@ namespace Phase2.Model.Calculation
                 area.SFMaleReqBasin = share ? 0 : basinM;
                 area.SFFemaleReqWC = wcF;
                 area.SFFemaleReqBasin = basinF;
-                area.SFMaleReqUrinal = _N.SanFitMaleUrinal(gid, m, wcM);
-                area.SFShareReqBath = _N.SanFitMaleBath(gid, m, wcM) + _N.SanFitFemaleBath(gid, wcF);
+                area.SFMaleReqUrinal = urinalM;
+                area.SFShareReqBath = bath;
             }
         }
 
