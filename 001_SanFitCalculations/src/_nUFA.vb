@@ -13,7 +13,8 @@ Public Class _nUFA
 
     ''' <summary>
     ''' Returns the male:female split as text for a use-class index, matching the division
-    ''' SanFitMale applies. Groups 2 and 13 report "-" because no split is made for them.
+    ''' SanFitMale applies. Groups 2 and 13 report "-" because no split is made for them, and so
+    ''' does group 7 under 25 under the revised rules, which gives it no female fitments.
     ''' </summary>
     Public Function SanFitMFRatio(ByVal SF_GID As Integer, Optional ByVal TotalCapacity As Integer = 500) As String
         Dim mf As String
@@ -36,7 +37,7 @@ Public Class _nUFA
         ' This block is a separate If, not an ElseIf. When SFNewCode is 0 but PNAP297_Bool is 1,
         ' it runs after the old block and overwrites its result.
         If (SFNewCode = 1 Or PNAP297_Bool = 1) Then
-            If (SF_GID = 1 Or SF_GID = 6 Or SF_GID = 9 Or SF_GID = 14 Or SF_GID = 15 Or SF_GID = 7) Then
+            If (SF_GID = 1 Or SF_GID = 6 Or SF_GID = 9 Or SF_GID = 14 Or SF_GID = 15 Or (SF_GID = 7 AndAlso TotalCapacity >= 25)) Then
                 mf = "1:1.5"
             ElseIf SF_GID = 2 Then
                 mf = "-"

@@ -50,6 +50,8 @@ Public Class NUFATests
         Assert.Equal(0, n.SanFitFemaleWC(7, 24, "15"))
         Assert.Equal(0, n.SanFitFemaleBasin(7, 24, "15", 0))
         Assert.Equal(1, n.SanFitFemaleWC(7, 25, "15"))
+        Assert.Equal("-", n.SanFitMFRatio(7, 24))
+        Assert.Equal("1:1.5", n.SanFitMFRatio(7, 25))
     End Sub
 
     <Fact>
