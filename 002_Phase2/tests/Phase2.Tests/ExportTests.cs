@@ -52,6 +52,8 @@ namespace Phase2.Tests
             // Domestic sums each row's Area (Flat A 90 + Flat B 81), non-domestic its Objects' PickedArea (60 + 120).
             Assert.Equal(171.0, viewModel.TSEsCalculations.Dom_TOTAL_POINT_TSE);
             Assert.Equal(180.0, viewModel.TSEsCalculations.NonDom_TOTAL_POINT_TSE);
+            // Only the office lift shaft (8) is non-domestic lift-shaft GFA.
+            Assert.Equal(8.0, viewModel.GFACalculations.NonDom_LS_GFA);
             // Only Flat B (1/F, 60 above ground) lies over 15 m.
             Assert.Equal(81.0, viewModel.SetBackCoveradjustCalculations.Dom_OVERHEIGHT_TSE);
             viewModel.LandsDFigures(BDExportCommand.doc);

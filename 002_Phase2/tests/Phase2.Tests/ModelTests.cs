@@ -94,6 +94,32 @@ namespace Phase2.Tests
         }
 
         [Fact]
+        public void LiftShaftsAndSetbacksCountOnTheirOwnSide()
+        {
+            const string bdOnly = "Non-domestic area to be disregarded from BD GFA calculations only";
+            const string landsDOnly = "Non-domestic area to be disregarded from LandsD GFA calculations only";
+            var doc = new Document
+            {
+                globalParams = new Dictionary<string, object>(),
+                areas = new List<AreaObject>
+                {
+                    new AreaObject { GFA_Definition = "Non-domestic area", RoomArea = 100 },
+                    new AreaObject { GFA_Definition = bdOnly, GFA_Concession_Definition = "18 Larger lift shaft - Office", RoomArea = 8 },
+                    new AreaObject { GFA_Definition = landsDOnly, RoomArea = 4 },
+                    new AreaObject { GFA_Definition = landsDOnly, GFA_Concession_Definition = "18 Larger lift shaft - Hotel", RoomArea = 6 },
+                    new AreaObject { SiteSetback = "Setback for domestic buildings under PNAP APP-132", RoomArea = 7 }
+                }
+            };
+            var viewModel = new MainViewModel(doc);
+            viewModel.LandsDFigures(doc);
+            // The lift shafts are left out of the non-domestic GFA kept via LS.
+            Assert.Equal(100.0, viewModel.AreaListCalculations.ExcemptedGfaForNonDomviaLS);
+            Assert.Equal(4.0, viewModel.AreaListCalculations.ExcemptedGfaForNonDomviaLSLands);
+            Assert.Equal(7.0, viewModel.SetBackCoveradjustCalculations.DomSetback);
+            Assert.Equal(0.0, viewModel.SetBackCoveradjustCalculations.NonDomSetback);
+        }
+
+        [Fact]
         public void AddingNameForRangeNamesTheCornersInclusive()
         {
             string path = Path.Combine(Path.GetTempPath(), Guid.NewGuid() + ".xlsx");

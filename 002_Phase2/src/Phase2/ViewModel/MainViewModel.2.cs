@@ -261,9 +261,8 @@ namespace Phase2.ViewModel
                 // in DomHotelLSValues or equal to LSOfficeValue.
                 double DomLSGFA = AreaReport.ToList().Where(x => Para.DomHotelLSValues.Contains(x.GFA_Concession_Definition) || x.GFA_Concession_Definition == Para.LSOfficeValue).SelectMany(x => x.Objects).Sum(a => a.PickedArea);
 
-                // Takes every row whose concession differs from LSDomValue, whatever its
-                // GFA_Definition.
-                double NonDomLSGFA = AreaReport.ToList().Where(x => x.GFA_Concession_Definition != Para.LSDomValue).SelectMany(x => x.Objects).Sum(a => a.PickedArea);
+                // Takes rows whose concession is in NonDomLSValues, whatever their GFA_Definition.
+                double NonDomLSGFA = AreaReport.ToList().Where(x => Para.NonDomLSValues.Contains(x.GFA_Concession_Definition)).SelectMany(x => x.Objects).Sum(a => a.PickedArea);
                 // Takes rows whose concession is not in NonDomLSValues, again without regard to
                 // GFA_Definition.
                 double NonDomOther = AreaReport.ToList().Where(x => !Para.NonDomLSValues.Contains(x.GFA_Concession_Definition)).SelectMany(x => x.Objects).Sum(a => a.PickedArea);
@@ -346,8 +345,8 @@ namespace Phase2.ViewModel
                     Dom_REBATE_SETBACK_TSE = AreaReport.Where(n => n.SiteCoverageDefinition == Para.DomSCvalue && UnitConversion.FeettoM(n.Elevation) - StreetLevel <= 15.0).Sum(a => a.Area),
                     NonDom_OVERHEIGHT_TSE = AreaReport.Where(n => n.SiteCoverageDefinition == Para.NonDomSCvalue && UnitConversion.FeettoM(n.Elevation) - StreetLevel > 15.0).Sum(a => a.Area),
                     NonDom_REBATE_SETBACK_TSE = AreaReport.Where(n => n.SiteCoverageDefinition == Para.NonDomSCvalue && UnitConversion.FeettoM(n.Elevation) - StreetLevel <= 15.0).Sum(a => a.Area),
-                    DomSetback = AreaReport.Where(pr => pr.SiteSetback == Para.SetbackNonDomValue).SelectMany(x => x.Objects).Sum(a => a.PickedArea),
-                    NonDomSetback = AreaReport.Where(pr => pr.SiteSetback == Para.SetbackDomValue).SelectMany(x => x.Objects).Sum(a => a.PickedArea)
+                    DomSetback = AreaReport.Where(pr => pr.SiteSetback == Para.SetbackDomValue).SelectMany(x => x.Objects).Sum(a => a.PickedArea),
+                    NonDomSetback = AreaReport.Where(pr => pr.SiteSetback == Para.SetbackNonDomValue).SelectMany(x => x.Objects).Sum(a => a.PickedArea)
                 };
 
             }
@@ -570,14 +569,14 @@ namespace Phase2.ViewModel
 
                     ExcemptedGfaForNonDomviaLS = AreaReport.ToList().Where(x => Para.NonDomGFAvalues.Contains(x.GFA_Definition) || (Para.NonDomExemptAreavalues.Contains(x.GFA_Definition)
                       && (x.GFA_Concession_Definition == Para.LSHotelValue || x.GFA_Concession_Definition == Para.LSOfficeValue)))
-                    .SelectMany(x => x.Objects).Where(n => (Para.LNDNonDomGFAvalues.Contains(n.GFA_Definition)) && (n.GFA_Concession_Definition != Para.LSHotelValue || n.GFA_Concession_Definition != Para.LSOfficeValue)).Sum(a => a.PickedArea),
+                    .SelectMany(x => x.Objects).Where(n => (Para.LNDNonDomGFAvalues.Contains(n.GFA_Definition)) && (n.GFA_Concession_Definition != Para.LSHotelValue && n.GFA_Concession_Definition != Para.LSOfficeValue)).Sum(a => a.PickedArea),
 
                     ExcemptedGfaForDomviaLSLands = AreaReport.ToList().Where(x => Para.DomGFAvalues.Contains(x.GFA_Definition) || (Para.DomExemptAreavalues.Contains(x.GFA_Definition) && x.GFA_Concession_Definition == Para.LSDomValue))
                     .SelectMany(x => x.Objects).Where(n => n.GFA_Definition == Para.LandsDDomExemptAreavalue && n.GFA_Concession_Definition != Para.LSDomValue).Sum(a => a.PickedArea),
 
                     ExcemptedGfaForNonDomviaLSLands = AreaReport.ToList().Where(x => Para.NonDomGFAvalues.Contains(x.GFA_Definition) || (Para.NonDomExemptAreavalues.Contains(x.GFA_Definition)
                      && (x.GFA_Concession_Definition == Para.LSHotelValue || x.GFA_Concession_Definition == Para.LSOfficeValue)))
-                    .SelectMany(x => x.Objects).Where(n => (n.GFA_Definition == Para.LandsDNonDomExemptAreavalue) && (n.GFA_Concession_Definition != Para.LSHotelValue || n.GFA_Concession_Definition != Para.LSOfficeValue)).Sum(a => a.PickedArea),
+                    .SelectMany(x => x.Objects).Where(n => (n.GFA_Definition == Para.LandsDNonDomExemptAreavalue) && (n.GFA_Concession_Definition != Para.LSHotelValue && n.GFA_Concession_Definition != Para.LSOfficeValue)).Sum(a => a.PickedArea),
 
 
                     Non_Domestic_UFA_Areas_not_meeting_BPIU_Requirement = AreaReport.ToList().Where(x => Para.DomExemptAreavalues.Contains(x.GFA_Definition) && x.Area < 6.5).SelectMany(x => x.Objects).Where(n => Para.DomExemptAreavalues.Contains(n.GFA_Definition)).Sum(a => a.PickedArea) +
