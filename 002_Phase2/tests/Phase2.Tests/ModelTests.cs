@@ -53,7 +53,7 @@ namespace Phase2.Tests
         [Fact]
         public void ClassificationsOutsideTheTablesGiveNoRegulationOrFactor()
         {
-            var n = new _nUFA();
+            var n = new SanFitCalculator();
             Assert.Equal("4", n.GetRegulation("1b_Flats not covered by the above"));
             Assert.Equal("", n.GetRegulation("4a_Others"));
             Assert.Equal("", n.GetRegulation(null));
@@ -64,7 +64,7 @@ namespace Phase2.Tests
         [Fact]
         public void SmallWorkplaceSharesItsToilet()
         {
-            var n = new _nUFA();
+            var n = new SanFitCalculator();
             Assert.Equal(13, n.SF_GID("5", 10));
             Assert.Equal(8, n.SF_GID("5", 11));
             Assert.Equal("10", n.SanFitShareString(13, 10));
@@ -74,7 +74,7 @@ namespace Phase2.Tests
         [Fact]
         public void CapacityTakesPersonCountThenActualCountThenFactor()
         {
-            var n = new _nUFA();
+            var n = new SanFitCalculator();
             Assert.Equal(7, n.SFCapacity(new AreaObject { Person_Count = 7, RoomArea = 90, Use_Classification = "2_Dormitories" }));
             Assert.Equal(12, n.SFCapacity(new AreaObject { Actual_No_of_Person = 12, RoomArea = 90, Use_Classification = "4a_Others" }));
             Assert.Equal(19, n.SFCapacity(new AreaObject { RoomArea = 91, Overriding_Occupancy_Factor = 5, Use_Classification = "2_Dormitories" }));

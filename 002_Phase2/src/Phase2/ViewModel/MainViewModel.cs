@@ -186,12 +186,12 @@ namespace Phase2.ViewModel
         }
 
         /// <summary>
-        /// For each SF zone, its capacity and the fitments required (SanFit and _nUFA) beside those
+        /// For each SF zone, its capacity and the fitments required (SanFit and SanFitCalculator) beside those
         /// provided: the fittings in the zone's rooms, counted by family and toilet type.
         /// </summary>
         private List<(string, object)> SanitaryFitmentFigures(Document doc)
         {
-            var nUFA = new SanFitCalculations._nUFA();
+            var calculator = new SanFitCalculations.SanFitCalculator();
             var figures = new List<(string, object)>();
             string[] wc = { Para.WaterclosetSanFitFamily, Para.accessibleWCSSanFitFamily };
             string[] basin = { Para.BasinSanFitFamily };
@@ -201,7 +201,7 @@ namespace Phase2.ViewModel
             string[] all = male.Concat(female).Concat(share).ToArray();
             foreach (var zone in AreaReport.Where(a => !string.IsNullOrEmpty(a.Object_SF_Zone)).GroupBy(a => a.Object_SF_Zone))
             {
-                nUFA.SFZoneRequirement(zone);
+                calculator.SFZoneRequirement(zone);
                 var req = zone.First();
                 var fittings = doc.plmSanFitfamilyInstanceObjs.Where(p => p.Obj_SF_Zone == zone.Key).ToList();
                 Func<string[], string[], int> provided = (families, types) =>

@@ -3,7 +3,7 @@
  * code, SF_GID maps that code (and, for regulation 5, the capacity) to a group number, and the
  * remaining methods switch on that group number. The share and male-or-female string methods are
  * complementary: for any group and integer capacity, one returns the count and the other returns
- * "N/A". SanFitMaleInt also reads SFNewCode on the _nUFA instance to choose between two rule sets.
+ * "N/A". SanFitMaleInt also reads SFNewCode on the SanFitCalculator instance to choose between two rule sets.
  * GetOccupancyFactor reads a second table keyed by the same classification strings. BFAWC and
  * BFAUrinal size the accessible fittings from non-domestic counts.
  */
@@ -28,9 +28,9 @@ namespace Phase2.Model.Calculation
         /// <summary>
         /// Sanitary Fittings Share Calculation String
         /// </summary>
-        /// <param name="_N">UFA Number</param>
+        /// <param name="calculator">Sanitary fitment calculator</param>
         /// <returns>Contribution String</returns>
-        public static String SanFitShareString(this _nUFA _N, int SF_GID, int SF_CapacitySum)
+        public static String SanFitShareString(this SanFitCalculator calculator, int SF_GID, int SF_CapacitySum)
         {
             // Groups 2 and 13 are always shared. Group 7 is shared only below 25, so 24 returns
             // "24" and 25 returns "N/A". Every other group, including 0 for an unknown regulation,
@@ -49,9 +49,9 @@ namespace Phase2.Model.Calculation
         /// <summary>
         /// Sanitary Fittings Female String Calculation
         /// </summary>
-        /// <param name="_N">UFA Number</param>
+        /// <param name="calculator">Sanitary fitment calculator</param>
         /// <returns>Contribution String</returns>
-        public static String SanFitMaleOrFemaleString(this _nUFA _N, int SF_GID, int SF_CapacitySum)
+        public static String SanFitMaleOrFemaleString(this SanFitCalculator calculator, int SF_GID, int SF_CapacitySum)
         {
             // Mirrors SanFitShareString case by case, so a capacity is reported either as shared
             // or as male-or-female, never both.
@@ -70,9 +70,9 @@ namespace Phase2.Model.Calculation
         /// <summary>
         /// Sanitary Fittings Female String Calculation
         /// </summary>
-        /// <param name="_N">UFA Number</param>
+        /// <param name="calculator">Sanitary fitment calculator</param>
         /// <returns>Contribution String</returns>
-        public static String SanFitMaleOrFemaleString(this _nUFA _N, int SF_GID, string SF_CapacitySum)
+        public static String SanFitMaleOrFemaleString(this SanFitCalculator calculator, int SF_GID, string SF_CapacitySum)
         {
             // Text that does not parse leaves the number at 0. This only matters for group 7,
             // where it then counts as below 25 and gives "N/A". The other branches return the
@@ -94,9 +94,9 @@ namespace Phase2.Model.Calculation
         /// Male count from a capacity, always rounded down by integer division. An SFNewCode of 0
         /// selects the first rule set and any other value selects the second.
         /// </summary>
-        public static int SanFitMaleInt(this _nUFA _N, int SF_GID, int SF_CapacitySum)
+        public static int SanFitMaleInt(this SanFitCalculator calculator, int SF_GID, int SF_CapacitySum)
         {
-            if (_N.SFNewCode == 0)
+            if (calculator.SFNewCode == 0)
             {
                 switch (SF_GID)
                 {
@@ -143,7 +143,7 @@ namespace Phase2.Model.Calculation
         /// <summary>
         /// Sanitary Fittings Group ID
         /// </summary>
-        public static int SF_GID(this _nUFA _N, string Regulation, int Capacity = 500)
+        public static int SF_GID(this SanFitCalculator calculator, string Regulation, int Capacity = 500)
         {
             // Codes usually come from GetRegulation. Any unmatched code, including the empty
             // string it returns for an unknown classification, gives group 0, which falls into the
@@ -193,7 +193,7 @@ namespace Phase2.Model.Calculation
         /// </summary>
         /// <param name="classification"></param>
         /// <returns>Regulation, or an empty string when unknown</returns>
-        public static string GetRegulation(this _nUFA _N, string classification)
+        public static string GetRegulation(this SanFitCalculator calculator, string classification)
         {
             // The null check comes first because a Dictionary lookup throws on a null key. Keys
             // must match the table text exactly, including case and spacing.
@@ -207,7 +207,7 @@ namespace Phase2.Model.Calculation
         /// </summary>
         /// <param name="classification"></param>
         /// <returns>Occupancy factor, or 0 when unknown</returns>
-        public static double GetOccupancyFactor(this _nUFA _N, string classification)
+        public static double GetOccupancyFactor(this SanFitCalculator calculator, string classification)
         {
             // Gives -1.0 for the "Others" entries and 0.0 for any classification not in the table,
             // so the two cases stay distinct. Some classifications that do have a regulation, such
@@ -246,11 +246,11 @@ namespace Phase2.Model.Calculation
         /// classifications (occupancy factor -1), its actual count; else its picked area over the
         /// occupancy factor (the overriding one where given), rounded up. No factor gives 0.
         /// </summary>
-        public static int SFCapacity(this _nUFA _N, AreaObject area)
+        public static int SFCapacity(this SanFitCalculator calculator, AreaObject area)
         {
             if (area.Person_Count > 0)
                 return area.Person_Count;
-            double factor = area.Overriding_Occupancy_Factor > 0 ? area.Overriding_Occupancy_Factor : _N.GetOccupancyFactor(area.Use_Classification);
+            double factor = area.Overriding_Occupancy_Factor > 0 ? area.Overriding_Occupancy_Factor : calculator.GetOccupancyFactor(area.Use_Classification);
             if (factor < 0)
                 return (int)area.Actual_No_of_Person;
             if (factor == 0)
@@ -263,20 +263,20 @@ namespace Phase2.Model.Calculation
         /// the category of its first classified area, and stores both on every area of the zone. Groups that
         /// share (SanFitShareString) get shared counts, the others male and female counts.
         /// </summary>
-        public static void SFZoneRequirement(this _nUFA _N, IEnumerable<AreaObject> zoneAreas)
+        public static void SFZoneRequirement(this SanFitCalculator calculator, IEnumerable<AreaObject> zoneAreas)
         {
-            int capacity = zoneAreas.Sum(a => _N.SFCapacity(a));
+            int capacity = zoneAreas.Sum(a => calculator.SFCapacity(a));
             string category = zoneAreas.Select(a => a.SF_Category).FirstOrDefault(c => c != "") ?? "";
-            int gid = _N.SF_GID(category, capacity);
-            string m = _N.SanFitMale(gid, capacity);
-            string f = _N.SanFitFemale(gid, capacity, m);
-            int wcM = _N.SanFitMaleWC(gid, capacity, m);
-            int wcF = _N.SanFitFemaleWC(gid, capacity, f);
-            int basinM = _N.SanFitMaleBasin(gid, m, wcM);
-            int basinF = _N.SanFitFemaleBasin(gid, capacity, f, wcF);
-            int urinalM = _N.SanFitMaleUrinal(gid, m, wcM);
-            int bath = _N.SanFitMaleBath(gid, m, wcM) + _N.SanFitFemaleBath(gid, wcF);
-            bool share = _N.SanFitShareString(gid, capacity) != "N/A";
+            int gid = calculator.SF_GID(category, capacity);
+            string m = calculator.SanFitMale(gid, capacity);
+            string f = calculator.SanFitFemale(gid, capacity, m);
+            int wcM = calculator.SanFitMaleWC(gid, capacity, m);
+            int wcF = calculator.SanFitFemaleWC(gid, capacity, f);
+            int basinM = calculator.SanFitMaleBasin(gid, m, wcM);
+            int basinF = calculator.SanFitFemaleBasin(gid, capacity, f, wcF);
+            int urinalM = calculator.SanFitMaleUrinal(gid, m, wcM);
+            int bath = calculator.SanFitMaleBath(gid, m, wcM) + calculator.SanFitFemaleBath(gid, wcF);
+            bool share = calculator.SanFitShareString(gid, capacity) != "N/A";
             foreach (var area in zoneAreas)
             {
                 area.SFZoneCapacity = capacity;

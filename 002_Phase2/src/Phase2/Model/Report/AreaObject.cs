@@ -735,10 +735,10 @@ namespace Phase2.Model.Report
         {
             get
             {
-                // A new _nUFA is built on every read and passed to GetRegulation, so the result
+                // A new SanFitCalculator is built on every read and passed to GetRegulation, so the result
                 // depends only on Use_Classification and that fresh instance.
-                SanFitCalculations._nUFA _nNFA = new SanFitCalculations._nUFA();
-                string Regulation = Phase2.Model.Calculation.SanFit.GetRegulation(_nNFA,Use_Classification);
+                SanFitCalculations.SanFitCalculator calculator = new SanFitCalculations.SanFitCalculator();
+                string Regulation = Phase2.Model.Calculation.SanFit.GetRegulation(calculator, Use_Classification);
                 if (Regulation == "4")// Other Use
                 {
                     if (Sf_Separate_Fitment_with_Urinal == "Yes")
@@ -765,8 +765,8 @@ namespace Phase2.Model.Report
         {
             get 
             {
-                SanFitCalculations._nUFA _nNFA = new SanFitCalculations._nUFA();
-                string Regulation = Phase2.Model.Calculation.SanFit.GetRegulation(_nNFA, Use_Classification);
+                SanFitCalculations.SanFitCalculator calculator = new SanFitCalculations.SanFitCalculator();
+                string Regulation = Phase2.Model.Calculation.SanFit.GetRegulation(calculator, Use_Classification);
                 
                 return Regulation;
             }

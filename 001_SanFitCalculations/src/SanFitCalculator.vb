@@ -1,4 +1,4 @@
-Public Class _nUFA
+Public Class SanFitCalculator
     ''' <summary>
     ''' Rule flag shared by every method: 1 makes the revised-rule blocks for groups 1, 6, 7 and 9
     ''' run even when SFNewCode is 0. It alone chooses the sub-rule for group 14. It is read, never

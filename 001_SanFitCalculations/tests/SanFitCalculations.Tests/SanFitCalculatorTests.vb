@@ -1,9 +1,9 @@
-Public Class NUFATests
+Public Class SanFitCalculatorTests
 
     ' The chain as SFZoneRequirement runs it: males, females, then WCs and basins from them.
     <Fact>
     Public Sub OfficeOfHundredGetsFitmentsFromItsSplit()
-        Dim n As New _nUFA()
+        Dim n As New SanFitCalculator()
         Dim m As String = n.SanFitMale(8, 100)
         Dim f As String = n.SanFitFemale(8, 100, m)
         Assert.Equal("50", m)
@@ -18,7 +18,7 @@ Public Class NUFATests
     <InlineData(1, 1, 7, "3", "4")>
     <InlineData(1, 2, 30, "-", "-")>
     Public Sub SplitFollowsTheRuleSetAndGroup(newCode As Integer, gid As Integer, capacity As Integer, male As String, female As String)
-        Dim n As New _nUFA With {.SFNewCode = newCode}
+        Dim n As New SanFitCalculator With {.SFNewCode = newCode}
         Dim m As String = n.SanFitMale(gid, capacity)
         Assert.Equal(male, m)
         Assert.Equal(female, n.SanFitFemale(gid, capacity, m))
@@ -26,7 +26,7 @@ Public Class NUFATests
 
     <Fact>
     Public Sub PNAP297FlagOverridesTheOldRules()
-        Dim n As New _nUFA With {.SFNewCode = 0, .PNAP297_Bool = 1}
+        Dim n As New SanFitCalculator With {.SFNewCode = 0, .PNAP297_Bool = 1}
         Assert.Equal("1:1.5", n.SanFitMFRatio(1))
         Assert.Equal("200", n.SanFitMale(1, 500))
         Assert.Equal(4, n.SanFitMaleBasin(1, "1200", 4))
@@ -37,7 +37,7 @@ Public Class NUFATests
 
     <Fact>
     Public Sub WCBandsAddOnePerStartedStep()
-        Dim n As New _nUFA()
+        Dim n As New SanFitCalculator()
         Assert.Equal(4, n.SanFitMaleWC(1, 3000, "1200"))
         Assert.Equal(3, n.SanFitMaleWC(2, 21, "-"))
         n.SFNewCode = 0
@@ -46,7 +46,7 @@ Public Class NUFATests
 
     <Fact>
     Public Sub RestaurantUnderTwentyFiveHasNoFemaleProvision()
-        Dim n As New _nUFA()
+        Dim n As New SanFitCalculator()
         Assert.Equal(0, n.SanFitFemaleWC(7, 24, "15"))
         Assert.Equal(0, n.SanFitFemaleBasin(7, 24, "15", 0))
         Assert.Equal(1, n.SanFitFemaleWC(7, 25, "15"))
@@ -56,7 +56,7 @@ Public Class NUFATests
 
     <Fact>
     Public Sub ClassNamesMapExactly()
-        Dim n As New _nUFA()
+        Dim n As New SanFitCalculator()
         Assert.Equal(16, n.SanFitIndex("SanFit-6A-Sports Stadia"))
         Assert.Equal(0, n.SanFitIndex("sanfit-5-office"))
         Assert.Null(n.SanFitUse("sanfit-5-office"))
