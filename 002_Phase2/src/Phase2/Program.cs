@@ -57,21 +57,21 @@ namespace Phase2
             // through ToString and parsed, so a non-numeric Elevation or levelIndex throws.
             for (int z=0;z<levelDicts.Count();z++)
             {
-                Level l1 = new Level();
-                var m2 = levelDicts[z];
-                l1.allParams = m2;
-                if(m2.ContainsKey("Name")) l1.Name = m2["Name"].ToString();
-                if (m2.ContainsKey("Elevation"))
-                    l1.Elevation = Double.Parse(m2["Elevation"].ToString());
-                if (m2.ContainsKey("levelIndex"))
-                    l1.index = int.Parse(m2["levelIndex"].ToString());
+                Level level = new Level();
+                var levelDict = levelDicts[z];
+                level.allParams = levelDict;
+                if(levelDict.ContainsKey("Name")) level.Name = levelDict["Name"].ToString();
+                if (levelDict.ContainsKey("Elevation"))
+                    level.Elevation = Double.Parse(levelDict["Elevation"].ToString());
+                if (levelDict.ContainsKey("levelIndex"))
+                    level.index = int.Parse(levelDict["levelIndex"].ToString());
                 
                 ////BUD-GBP-Common-Premises_Location
-                if (m2.ContainsKey("BUD-GBP-Common-Premises_Location")) l1.NameBUDGBPCommonPremisesLocation = m2["BUD-GBP-Common-Premises_Location"].ToString();
+                if (levelDict.ContainsKey("BUD-GBP-Common-Premises_Location")) level.NameBUDGBPCommonPremisesLocation = levelDict["BUD-GBP-Common-Premises_Location"].ToString();
                 // The flag is stored as text: 0 becomes "No" and any other integer becomes "Yes".
-                if (m2.ContainsKey("BUD-GBP-Level-Invalid_Level")) l1.NameBUDGBPLevelInvalidLevel = int.Parse(m2["BUD-GBP-Level-Invalid_Level"].ToString()) == 0 ? "No" : "Yes";
-                if (m2.ContainsKey("BUD-GBP-Level-Roof_Over_highest_UFS")) l1.NameBUDGBPLevelRoofOverhighestUFS = int.Parse(m2["BUD-GBP-Level-Roof_Over_highest_UFS"].ToString()) == 0 ? "No" : "Yes";
-                LevelObjs.Add(l1);
+                if (levelDict.ContainsKey("BUD-GBP-Level-Invalid_Level")) level.NameBUDGBPLevelInvalidLevel = int.Parse(levelDict["BUD-GBP-Level-Invalid_Level"].ToString()) == 0 ? "No" : "Yes";
+                if (levelDict.ContainsKey("BUD-GBP-Level-Roof_Over_highest_UFS")) level.NameBUDGBPLevelRoofOverhighestUFS = int.Parse(levelDict["BUD-GBP-Level-Roof_Over_highest_UFS"].ToString()) == 0 ? "No" : "Yes";
+                LevelObjs.Add(level);
             }
             for (int i=0;i< areaDicts.Count(); i++)
             {
@@ -109,13 +109,13 @@ namespace Phase2
                 // as it is.
                 if (AreaObjs[i].Elevation.ToString().Contains(".")&&regex.IsMatch(AreaObjs[i].Elevation.ToString()))
                 {
-                    string m1 = AreaObjs[i].Elevation.ToString();
-                    string[] m11 = m1.Split('.');
-                    var m12 = m11[1].Length;
-                    if (m12 > 6)
+                    string elevationText = AreaObjs[i].Elevation.ToString();
+                    string[] elevationParts = elevationText.Split('.');
+                    var decimals = elevationParts[1].Length;
+                    if (decimals > 6)
                     {
-                        m1 = m11[0] + "." + m11[1].Substring(0, (m12 - 2));
-                        AreaObjs[i].Elevation = Double.Parse(m1);
+                        elevationText = elevationParts[0] + "." + elevationParts[1].Substring(0, (decimals - 2));
+                        AreaObjs[i].Elevation = Double.Parse(elevationText);
                     }
                 }
                 //获取楼层
@@ -207,16 +207,16 @@ namespace Phase2
             doc.AllCarparkFamiliesInstance = FurCarparkFamilyObjs;
             if (type == 1)
             {
-                BDExportCommand commandObj1 = new BDExportCommand();
+                BDExportCommand command = new BDExportCommand();
                 string message = "";
                 // The full workbook path, not its directory, is handed to the command.
-                commandObj1.Execute(doc, ref message, configPath);
+                command.Execute(doc, ref message, configPath);
             }
             else if (type == 3)
             {
-                LansDExportCommand commandObj3 = new LansDExportCommand();
+                LandsDExportCommand command = new LandsDExportCommand();
                 string message = "";
-                commandObj3.Execute(doc, ref message, configPath);
+                command.Execute(doc, ref message, configPath);
             }
         }
     }

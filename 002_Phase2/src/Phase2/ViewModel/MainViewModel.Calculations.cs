@@ -239,12 +239,12 @@ namespace Phase2.ViewModel
             {
                 // Domestic and non-domestic exempt areas take the rows whose GFA_Definition is in
                 // the matching exempt list, flattened to their objects and summed below.
-                var gfa = AreaReport.ToList().Where(x => Para.DomExemptAreavalues.Contains(x.GFA_Definition)).SelectMany(x => x.Objects);
-                var gfa2 = AreaReport.ToList().Where(x => Para.NonDomExemptAreavalues.Contains(x.GFA_Definition)).SelectMany(x => x.Objects);
+                var domExemptObjs = AreaReport.ToList().Where(x => Para.DomExemptAreavalues.Contains(x.GFA_Definition)).SelectMany(x => x.Objects);
+                var nonDomExemptObjs = AreaReport.ToList().Where(x => Para.NonDomExemptAreavalues.Contains(x.GFA_Definition)).SelectMany(x => x.Objects);
                 // The sums are plain additions over the flattened objects, so an empty selection
                 // gives 0 rather than an error.
-                double DomExempt = gfa.Sum(a => a.PickedArea);
-                double NonDomExempt = gfa2.Sum(a => a.PickedArea);
+                double DomExempt = domExemptObjs.Sum(a => a.PickedArea);
+                double NonDomExempt = nonDomExemptObjs.Sum(a => a.PickedArea);
                 // Domestic GFA takes rows with a domestic GFA definition plus exempt rows whose
                 // concession equals LSDomValue, so such an exempt row counts both here and in
                 // DomExempt above.

@@ -213,7 +213,7 @@ namespace Phase2.Model.Calculation
             // so the two cases stay distinct. Some classifications that do have a regulation, such
             // as the cinema and fixed or bench seating entries, have no factor here and also give
             // 0.0.
-            if (classification != null && dataDictionary.TryGetValue(classification, out double factor))
+            if (classification != null && OccupancyFactorMap.TryGetValue(classification, out double factor))
                 return factor;
             return 0.0;
         }
@@ -341,7 +341,7 @@ namespace Phase2.Model.Calculation
         /// not the same set. "Others" entries carry -1.0, and several classifications present in
         /// RegulationMap are absent here.
         /// </summary>
-        private static readonly Dictionary<string, double> dataDictionary = new Dictionary<string, double>()
+        private static readonly Dictionary<string, double> OccupancyFactorMap = new Dictionary<string, double>()
         {
             { "1a_Single family house up to three storeys high", 9.0 },
             { "1b_Flats with corridor or balcony access having five or more flats on each floor served by each staircase", 9.0 },

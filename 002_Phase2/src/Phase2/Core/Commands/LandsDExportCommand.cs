@@ -6,7 +6,7 @@ using Phase2.Model;
 
 namespace Phase2.Core.Commands
 {
-    public class LansDExportCommand
+    public class LandsDExportCommand
     {
         public void Execute(Document document, ref string message, string workbookPath)
         {
