@@ -50,12 +50,7 @@ namespace Phase2.Model
         {
             // Only Id reaches the lookup, so the result is null whenever no area in the shared
             // document carries that ID.
-            var ele = Core.Commands.BDExportCommand.doc.GetElement(Id);
-            if(ele == null)
-            {
-
-            }
-            return ele;
+            return Core.Commands.BDExportCommand.doc.GetElement(Id);
         }
     }
 }

@@ -858,14 +858,13 @@ namespace Phase2.ViewModel
         {
             get
             {
-                Carcal carcal;
-
                 // MiC and MiC_Gfa select the same objects: those in rows whose second concession
                 // equals MiCvalue and whose SiteCoverageDefinition is null or empty. MiC sums
                 // their PickedArea and MiC_Gfa their GrossFloorArea. gfabuild sums GrossFloorArea
                 // of greenery objects whose PrimaryZone starts with either prefix, counting each
-                // object once even if it matches both.
-                carcal = new Carcal()
+                // object once even if it matches both. Car50percent, Car100percent and
+                // OfficeShopPedestrianWalkwayValue are not set here, so they reach the caller as 0.
+                return new Carcal()
                 {
                     #region AreaReport0
 
@@ -901,9 +900,6 @@ namespace Phase2.ViewModel
                     #endregion
 
                 };
-                // Car50percent, Car100percent and OfficeShopPedestrianWalkwayValue are not set
-                // above, so they reach the caller as 0.
-                return carcal;
 
             }
         }

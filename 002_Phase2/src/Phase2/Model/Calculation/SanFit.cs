@@ -103,7 +103,7 @@ namespace Phase2.Model.Calculation
                     case 5:
                         // Two thirds for group 5 with the remainder discarded, so capacity 10
                         // gives 20 / 3 = 6.
-                        return (int)Math.DivRem(SF_CapacitySum * 2, 3, out int rem);
+                        return Math.DivRem(SF_CapacitySum * 2, 3, out int rem);
                     case 2:
                     case 13:
                         return SF_CapacitySum;
@@ -123,7 +123,7 @@ namespace Phase2.Model.Calculation
                     case 15:
                         // Two fifths, rounded down, so capacity 10 gives 20 / 5 = 4 and capacity
                         // 12 gives 24 / 5 = 4.
-                        return (int)Math.DivRem(SF_CapacitySum * 2, 5, out int rem);
+                        return Math.DivRem(SF_CapacitySum * 2, 5, out int rem);
                     case 2:
                     case 13:
                         return SF_CapacitySum;
@@ -131,7 +131,7 @@ namespace Phase2.Model.Calculation
                         // Below 25 the whole capacity is returned, matching the shared treatment
                         // of group 7 in the string methods. From 25 on it drops to two fifths, so
                         // 24 gives 24 but 25 gives 10.
-                        if (SF_CapacitySum < 25) return SF_CapacitySum; else return (int)Math.DivRem(SF_CapacitySum * 2, 5, out rem);
+                        if (SF_CapacitySum < 25) return SF_CapacitySum; else return Math.DivRem(SF_CapacitySum * 2, 5, out rem);
 
                     default:
                         return SF_CapacitySum / 2;

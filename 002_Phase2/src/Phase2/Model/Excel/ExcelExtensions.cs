@@ -19,7 +19,6 @@ namespace Phase2.Model.Excel
                 var worksheet = package.Workbook.Worksheets.Add("Sheet1");
 
                 // Write headers
-                int col = 1;
                 // Row 1 holds the property names in the order reflection returns them, and each
                 // data row uses that same order, so headers and values stay aligned.
                 var props = typeof(T).GetProperties();

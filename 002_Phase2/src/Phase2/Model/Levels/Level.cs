@@ -121,8 +121,6 @@ namespace Phase2.Model.Levels
 
         public static Level SetTheValueBasedOnAttributeName(Level aobj, object val, string attrName)
         {
-            string valStr = String.Empty;
-
             PropertyInfo[] properties = aobj.GetType().GetProperties();
 
             foreach (var propertyInfo in properties)

@@ -184,9 +184,6 @@ namespace Phase2.Model.Report
                 {
                     _premiseLocation = value;
                 }
-                else
-                {
-                }
             }
         }
 
@@ -622,9 +619,7 @@ namespace Phase2.Model.Report
         /// </summary>
         public double GreeneryPercent
         {
-            get { Greenery GR = new Greenery();
-                return GR.findFeatureFactor(GreeneryDefinition,PrimaryZone);
-            }
+            get { return new Greenery().findFeatureFactor(GreeneryDefinition,PrimaryZone); }
         }
 
 
@@ -735,10 +730,9 @@ namespace Phase2.Model.Report
         {
             get
             {
-                // A new SanFitCalculator is built on every read and passed to GetRegulation, so the result
-                // depends only on Use_Classification and that fresh instance.
-                SanFitCalculations.SanFitCalculator calculator = new SanFitCalculations.SanFitCalculator();
-                string Regulation = Phase2.Model.Calculation.SanFit.GetRegulation(calculator, Use_Classification);
+                // A new SanFitCalculator is built on every read and passed to GetRegulation, so the
+                // result depends only on Use_Classification and that fresh instance.
+                string Regulation = Phase2.Model.Calculation.SanFit.GetRegulation(new SanFitCalculations.SanFitCalculator(), Use_Classification);
                 if (Regulation == "4")// Other Use
                 {
                     if (Sf_Separate_Fitment_with_Urinal == "Yes")
@@ -765,10 +759,7 @@ namespace Phase2.Model.Report
         {
             get 
             {
-                SanFitCalculations.SanFitCalculator calculator = new SanFitCalculations.SanFitCalculator();
-                string Regulation = Phase2.Model.Calculation.SanFit.GetRegulation(calculator, Use_Classification);
-                
-                return Regulation;
+                return Phase2.Model.Calculation.SanFit.GetRegulation(new SanFitCalculations.SanFitCalculator(), Use_Classification);
             }
         }
 
@@ -982,12 +973,12 @@ namespace Phase2.Model.Report
                 TheDisplayAttribute = "";
                 // GetProperty matches the exact case-sensitive property name; a different case
                 // falls through to the pass-through branch.
-                System.Reflection.PropertyInfo prop = new AreaObject().GetType().GetProperty(aItem);
+                System.Reflection.PropertyInfo prop = typeof(AreaObject).GetProperty(aItem);
                 if (prop != null)
                 {
                     // A property with no attributes yields null here, which is added to the header
                     // list as null.
-                    TheDisplayAttribute = new AreaObject().GetType().GetProperty(aItem).CustomAttributes.Select(s => s.NamedArguments?.LastOrDefault().TypedValue.Value.ToString()).FirstOrDefault();
+                    TheDisplayAttribute = prop.CustomAttributes.Select(s => s.NamedArguments?.LastOrDefault().TypedValue.Value.ToString()).FirstOrDefault();
                 }
                 else
                 {
@@ -1020,9 +1011,7 @@ namespace Phase2.Model.Report
 
                 if (myAttribute.Any())
                 {
-                    var firstNamedAttr = myAttribute.FirstOrDefault();
-
-                    return firstNamedAttr.ToString() ;
+                    return myAttribute.FirstOrDefault().ToString() ;
                 }
             }
             return "";
@@ -1035,8 +1024,7 @@ namespace Phase2.Model.Report
         /// </summary>
         public static IEnumerable<Level> GetLevelwAObj(IEnumerable<AreaObject> AObjs)
         {
-            var LvC = new RevitLvComparer();
-            var uniqueLevels = new HashSet<Level>(LvC);
+            var uniqueLevels = new HashSet<Level>(new RevitLvComparer());
 
             foreach (AreaObject aObj in AObjs)
             {
