@@ -186,8 +186,8 @@ namespace Phase2.ViewModel
         }
 
         /// <summary>
-        /// For each SF zone, its capacity and the fitments required (SanFit and SanFitCalculator) beside those
-        /// provided: the fittings in the zone's rooms, counted by family and toilet type.
+        /// For each SF zone, its capacity and the fitments required (SanFit and SanFitCalculator)
+        /// beside those provided: the fittings in the zone's rooms, counted by family and toilet type.
         /// </summary>
         private List<(string, object)> SanitaryFitmentFigures(Document doc)
         {
